@@ -73,7 +73,7 @@ Public Class F_App
         If System.IO.File.Exists(f_StaticDefaultTargetMap) = False Then
             'If Task-Q_inbox file doesn't exist, create it
             Try
-                System.IO.File.Copy(f_AddinDirectory() & "Task-Q_Inbox.mmap", f_StaticDefaultTargetMap)
+                System.IO.File.Copy(f_AddinDirectory() & "\Task-Q_Inbox.mmap", f_StaticDefaultTargetMap)
             Catch ex As Exception
                 MsgBox(ex.ToString)
             End Try
