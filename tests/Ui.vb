@@ -12,6 +12,7 @@ Imports Microsoft.Win32
 Friend Module Ui
 
     Private host As Control
+    Private answerDepth As Integer
 
     Sub Run(action As Action)
         If host Is Nothing Then
@@ -40,17 +41,25 @@ Friend Module Ui
 
     ''' <summary>
     ''' Runs action on the UI thread; each modal window it opens goes to answer, and is closed if
-    ''' answer leaves it open. Returns the windows in the order they opened.
+    ''' answer leaves it open. Returns the windows in the order they opened. Windows open before the
+    ''' call are left alone, and within an answer only the innermost call answers.
     ''' </summary>
     Function Answering(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of Form)
         Dim seen As New List(Of Form)
+        Dim already As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
         Dim running As Boolean = True
+        Dim failure As Exception = Nothing
+        Dim level As Integer = Interlocked.Increment(answerDepth)
         Dim check As New MethodInvoker(Sub()
                                            For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If running AndAlso window.Modal AndAlso Not seen.Contains(window) Then
+                                               If running AndAlso level = answerDepth AndAlso window.Modal AndAlso Not seen.Contains(window) AndAlso Not already.Contains(window) Then
                                                    seen.Add(window)
-                                                   If answer IsNot Nothing Then answer(window)
-                                                   If Not window.IsDisposed AndAlso window.Visible Then Dismiss(window)
+                                                   Try
+                                                       If answer IsNot Nothing Then answer(window)
+                                                   Catch ex As Exception
+                                                       failure = ex
+                                                   End Try
+                                                   If Not window.IsDisposed AndAlso window.Visible AndAlso window.DialogResult = DialogResult.None Then Dismiss(window)
                                                End If
                                            Next
                                        End Sub)
@@ -66,7 +75,9 @@ Friend Module Ui
             Run(action)
         Finally
             running = False
+            Interlocked.Decrement(answerDepth)
         End Try
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         Return seen
     End Function
 
