@@ -309,19 +309,24 @@ Public Class F_Advanced
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                ofdialog.Dispose()
                 Exit Sub
 
             End Try
 
             ofdialog.Dispose()
 
+            ' Reloading the list selects its default entry, so the chosen map is selected again.
+            InitialiseTargetMapList()
+            cboTargetMap.Text = strNameTargetMap
+            strPathTargetMap = fiMap.FullName
+
         Else
             ofdialog.Dispose()
 
+            InitialiseTargetMapList()
+
         End If
-
-
-        InitialiseTargetMapList()
 
     End Sub
 

@@ -158,6 +158,7 @@ Public Class AdvancedTests
                     Dim added As XmlElement = TargetMaps().Last()
                     Assert.Equal({"Other.mmap", "Other.mmap", "False", other},
                                  {added.GetAttribute("Name"), added.GetAttribute("FileName"), added.GetAttribute("Default"), added.GetAttribute("FilePath")})
+                    Assert.Equal({"Other.mmap", other}, {advanced.cboTargetMap.Text, strPathTargetMap})
                     Dim again = Answering(Sub() Raise(advanced.pbAddTargetMap, "OnClick", EventArgs.Empty),
                                           Sub(window) If window.GetType().Name = "DialogForm" Then ChooseFile(window, other))
                     Assert.Equal("This file already exists in the Target Map List", MessageText(again.Last()))
