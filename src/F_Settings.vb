@@ -73,13 +73,13 @@ Public Class F_Settings
     End Sub
 
     Private Sub llClearTaskQ_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llClearTaskQ.LinkClicked
-        ' Load the XML file for the Task queue list
-        Dim xmlDoc As XmlDocument = New XmlDocument
-        xmlDoc.Load(M_Main.strFileXmlTaskQueueList)
-        ' Get the Root Node
-        Dim xmlNodeV As XmlNode = xmlDoc.SelectSingleNode("MyTasks")
-
         Try
+            ' Load the XML file for the Task queue list
+            Dim xmlDoc As XmlDocument = New XmlDocument
+            xmlDoc.Load(M_Main.strFileXmlTaskQueueList)
+            ' Get the Root Node
+            Dim xmlNodeV As XmlNode = xmlDoc.SelectSingleNode("MyTasks")
+
             ' RemoveAll drops the root's children and attributes but keeps the MyTasks element, so
             ' the saved file still has a root to load. If the root is missing, xmlNodeV is Nothing
             ' and the error is shown by the Catch.
