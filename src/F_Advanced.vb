@@ -401,7 +401,9 @@ Public Class F_Advanced
                 If boolClipboardHyperlink Then
                     If strClipboardValue.ToLower.StartsWith("www.") Or _
                        strClipboardValue.ToLower.StartsWith("http://") Or _
-                       strClipboardValue.ToLower.StartsWith("https://") Then
+                       strClipboardValue.ToLower.StartsWith("https://") Or _
+                       strClipboardValue.ToLower.StartsWith("ftp") Or _
+                       strClipboardValue.ToLower.StartsWith("mailto") Then
 
                         xelemTask.SetAttribute("Url", strClipboardValue)
                     End If

@@ -35,14 +35,18 @@ Public Class F_Settings
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 0)
             ' Passing False lets DeleteValue succeed when no Run entry under ProductName exists
             ' yet.
-            My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).DeleteValue(Application.ProductName, False)
+            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                keyRun.DeleteValue(Application.ProductName, False)
+            End Using
         ElseIf cbxStartTaskQWithMindManager.Checked = False Then
             cbxStartTaskQWithWindows.Checked = True
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 1)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithMindManager", 0)
             ' The Run entry, named after ProductName and pointing at this executable, makes
             ' Windows launch the helper at logon.
-            My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).SetValue(Application.ProductName, Application.ExecutablePath)
+            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                keyRun.SetValue(Application.ProductName, Application.ExecutablePath)
+            End Using
         End If
     End Sub
 
@@ -55,12 +59,16 @@ Public Class F_Settings
             cbxStartTaskQWithMindManager.Checked = False
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithMindManager", 0)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 1)
-            My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).SetValue(Application.ProductName, Application.ExecutablePath)
+            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                keyRun.SetValue(Application.ProductName, Application.ExecutablePath)
+            End Using
         ElseIf cbxStartTaskQWithWindows.Checked = False Then
             cbxStartTaskQWithMindManager.Checked = True
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 0)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithMindManager", 1)
-            My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).DeleteValue(Application.ProductName, False)
+            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                keyRun.DeleteValue(Application.ProductName, False)
+            End Using
         End If
     End Sub
 

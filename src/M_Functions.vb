@@ -15,6 +15,7 @@ Module M_Functions
 		strRegistryLocation = "Software\Mindjet\MindManager\" + strMindManagerVersion + "\Settings"
 		Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(strRegistryLocation, RegistryKeyPermissionCheck.ReadSubTree)
 		strLocalLibraryDirectory = key.GetValue("LocalLibraryDirectory")
+		key.Close()
 
 		Return strLocalLibraryDirectory
 	End Function
