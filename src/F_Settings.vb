@@ -44,9 +44,7 @@ Public Class F_Settings
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithMindManager", 0)
             ' The Run entry, named after ProductName and pointing at this executable, makes
             ' Windows launch the helper at logon.
-            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-                keyRun.SetValue(Application.ProductName, Application.ExecutablePath)
-            End Using
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run", Application.ProductName, Application.ExecutablePath)
         End If
     End Sub
 
@@ -59,9 +57,7 @@ Public Class F_Settings
             cbxStartTaskQWithMindManager.Checked = False
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithMindManager", 0)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 1)
-            Using keyRun As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-                keyRun.SetValue(Application.ProductName, Application.ExecutablePath)
-            End Using
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run", Application.ProductName, Application.ExecutablePath)
         ElseIf cbxStartTaskQWithWindows.Checked = False Then
             cbxStartTaskQWithMindManager.Checked = True
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings", "StartTaskQCaptureWithWindows", 0)
