@@ -178,7 +178,7 @@ Public Class F_Advanced
 
     End Sub
 
-    Private Sub dtpStartDate_ValueChanged(sender As Object, e As EventArgs) Handles dtpDate.ValueChanged
+    Private Sub dtpDate_ValueChanged(sender As Object, e As EventArgs) Handles dtpDate.ValueChanged
         ' The date is kept as a short date string in the current culture's format.
         datTaskDate = dtpDate.Value.ToShortDateString
     End Sub

@@ -108,7 +108,7 @@ Public Class F_App
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles tsExit.Click
+    Private Sub tsExit_Click(sender As Object, e As EventArgs) Handles tsExit.Click
         Me.Close()
     End Sub
 

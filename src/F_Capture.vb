@@ -38,7 +38,7 @@ Public Shared Function ReleaseCapture() As Boolean
 
     End Structure
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown
+    Private Sub F_Capture_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown
 
         If e.Button = MouseButtons.Left Then
 
@@ -113,7 +113,7 @@ Public Shared Function ReleaseCapture() As Boolean
 
     End Sub
 
-    Private Sub txtTopicText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTaskDescription.TextChanged
+    Private Sub txtTaskDescription_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTaskDescription.TextChanged
 
         ' Any text enables the button, including the initial placeholder. Enter only queues
         ' through PerformClick, which does nothing while the button is disabled.
@@ -232,7 +232,7 @@ Public Shared Function ReleaseCapture() As Boolean
 
     End Sub
 
-    Private Sub txtTopicText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTaskDescription.KeyPress
+    Private Sub txtTaskDescription_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTaskDescription.KeyPress
 
         If e.KeyChar = ChrW(Keys.Enter) Then
             btnAdd.PerformClick()
