@@ -148,27 +148,27 @@ Public Shared Function ReleaseCapture() As Boolean
 
         Try
 
-            Dim xmlStr As XmlDocument = New XmlDocument
+            Dim xmlDoc As XmlDocument = New XmlDocument
 
             ' The queue file must already exist and have a root element, or this throws and the
             ' task is not queued.
-            xmlStr.Load(strFileXmlTaskQueueList)
+            xmlDoc.Load(strFileXmlTaskQueueList)
 
-            Dim XMLelStr As XmlElement = xmlStr.CreateElement("Task")
+            Dim xmlTask As XmlElement = xmlDoc.CreateElement("Task")
 
             ' The Date is turned into a string using the current culture, so whatever reads the
             ' queue must parse it the same way. The same implicit conversion applies to Date,
             ' Duration and Milestone below.
-            XMLelStr.SetAttribute("DateRecorded", Date.Now)
-            XMLelStr.SetAttribute("Description", strTaskDescription)
-            XMLelStr.SetAttribute("Priority", strTaskPriority)
-            XMLelStr.SetAttribute("Progress", strTaskProgress)
-            XMLelStr.SetAttribute("DateType", strTaskDateType)
-            XMLelStr.SetAttribute("Date", datTaskDate)
-            XMLelStr.SetAttribute("Duration", intTaskDuration)
-            XMLelStr.SetAttribute("DurationUnit", strTaskDurationUnit)
-            XMLelStr.SetAttribute("Milestone", boolTaskMilestone)
-            XMLelStr.SetAttribute("Resources", strTaskResources)
+            xmlTask.SetAttribute("DateRecorded", Date.Now)
+            xmlTask.SetAttribute("Description", strTaskDescription)
+            xmlTask.SetAttribute("Priority", strTaskPriority)
+            xmlTask.SetAttribute("Progress", strTaskProgress)
+            xmlTask.SetAttribute("DateType", strTaskDateType)
+            xmlTask.SetAttribute("Date", datTaskDate)
+            xmlTask.SetAttribute("Duration", intTaskDuration)
+            xmlTask.SetAttribute("DurationUnit", strTaskDurationUnit)
+            xmlTask.SetAttribute("Milestone", boolTaskMilestone)
+            xmlTask.SetAttribute("Resources", strTaskResources)
 
             ' clipboard contents in URL and Notes
             Dim strClipText As String = ""
@@ -188,36 +188,36 @@ Public Shared Function ReleaseCapture() As Boolean
                         strClipText.ToLower.StartsWith("http://") Or _
                         strClipText.ToLower.StartsWith("https://") Then
                         ' URL present on clipboard to process as Hyperlink
-                        XMLelStr.SetAttribute("Url", strClipText)
+                        xmlTask.SetAttribute("Url", strClipText)
                     End If
                 Else
                     ' don't process clipboard URLs as hyperlink
-                    XMLelStr.SetAttribute("Url", "")
+                    xmlTask.SetAttribute("Url", "")
                 End If
 
                 ' Notes takes the whole clipboard text, even when the same text was also written
                 ' as Url.
                 If boolClipboardNotes Then
                     ' clipboard text to go in Notes attribute
-                    XMLelStr.SetAttribute("Notes", strClipText)
+                    xmlTask.SetAttribute("Notes", strClipText)
                 Else
                     ' not processing and url-notes from clipboard
-                    XMLelStr.SetAttribute("Notes", "")
+                    xmlTask.SetAttribute("Notes", "")
                 End If
 
             Else
 
                 ' Clipboard is empty
-                XMLelStr.SetAttribute("Url", "")
-                XMLelStr.SetAttribute("Notes", "")
+                xmlTask.SetAttribute("Url", "")
+                xmlTask.SetAttribute("Notes", "")
 
             End If
 
-            XMLelStr.SetAttribute("TargetMapPath", f_GetDefaultTargetMap())
-            XMLelStr.SetAttribute("TaskMapPart", strNameTaskMapPart)
+            xmlTask.SetAttribute("TargetMapPath", f_GetDefaultTargetMap())
+            xmlTask.SetAttribute("TaskMapPart", strNameTaskMapPart)
 
-            xmlStr.DocumentElement.AppendChild(XMLelStr)
-            xmlStr.Save(strFileXmlTaskQueueList)
+            xmlDoc.DocumentElement.AppendChild(xmlTask)
+            xmlDoc.Save(strFileXmlTaskQueueList)
 
             ' end of trap clipboard contents
 
