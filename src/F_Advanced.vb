@@ -248,8 +248,6 @@ Public Class F_Advanced
 
         'Show the Open File Dialog to select a new Map in the target folder
 
-        Dim boolFileExists As Boolean = True
-
         Dim ofdialog As New System.Windows.Forms.OpenFileDialog
         ofdialog.Title = "Select New Target Map"
         ofdialog.Filter = "Map Files|*.mmap"
@@ -292,10 +290,7 @@ Public Class F_Advanced
                 Next
 
                 If boolTargetMapExists = True Then
-
-                    If boolTargetMapExists = boolFileExists Then
-                        MsgBox("This file already exists in the Target Map List", MsgBoxStyle.Information, "Target Map Already Listed")
-                    End If
+                    MsgBox("This file already exists in the Target Map List", MsgBoxStyle.Information, "Target Map Already Listed")
                 Else
                     ' New entries use the file name for both Name and FileName and are never the
                     ' default.

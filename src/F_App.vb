@@ -92,9 +92,7 @@ Public Class F_App
         ' For WM_HOTKEY, WParam carries the id given to RegisterHotKey. Every message, hotkey or
         ' not, still goes on to the base WndProc.
         If m.Msg = WM_HOTKEY Then
-            Dim id As IntPtr = m.WParam
-            Dim sid As String = id.ToString()
-            Select Case sid
+            Select Case m.WParam.ToString()
                 Case "100"
                     Display_Capture()
                 Case "200"

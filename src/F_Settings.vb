@@ -104,7 +104,6 @@ Public Class F_Settings
         Dim result As DialogResult
         Dim ofd As OpenFileDialog = New OpenFileDialog
         Dim strSubKey As String = "HKEY_CURRENT_USER\Software\Olympic\TaskQ\Settings"
-        Dim temp As FileInfo
 
         ' Open the OFD
         result = ofd.ShowDialog()
@@ -112,9 +111,8 @@ Public Class F_Settings
         If result <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         ' Store the filename if OK is clicked
-        temp = New FileInfo(ofd.FileName)
         ' The stored map changes only after OK, so Cancel keeps the previous one.
-        fi_DefaultMap = temp
+        fi_DefaultMap = New FileInfo(ofd.FileName)
         txtDefaultMap.Text = fi_DefaultMap.Name
 
         ' Store the user defined default Inbox Map for incoming Tasks

@@ -32,11 +32,10 @@ Module M_CheckForUpdates
     ''' </summary>
     Function CheckUpdates() As Boolean
 
-        Dim hasInternet As Boolean = True
         Dim strVersionURL As String = "https://www.vendor-updates.example/addin_updates/TQ." & Version() & ".txt"
         Dim isInternet As Boolean = UrlIsValid("https://www.vendor-updates.example")
 
-        If isInternet = hasInternet Then
+        If isInternet Then
             If UrlIsValid(strVersionURL) Then
                 Return False
             Else

@@ -99,7 +99,7 @@ Module M_Main
 
 		' GetValue returns Nothing when the key or the value is missing. The user is then told,
 		' and "" is returned.
-		If My.Computer.Registry.GetValue(REG_location.ToString(), "DefaultTaskInboxMap", Nothing) IsNot Nothing Then
+		If My.Computer.Registry.GetValue(REG_location, "DefaultTaskInboxMap", Nothing) IsNot Nothing Then
 			strStaticMapPath = Registry.GetValue(REG_location, "DefaultTaskInboxMap", "")
 		Else
 			MsgBox("There is an issue locating the Default Task-Q Inbox Map. Task-Q may not have installed correctly. Please try again and contact support if the problem is not resolved")
@@ -116,9 +116,9 @@ Module M_Main
 
 		' The user-defined map wins over the installer default. Comparing Nothing with "" using =
 		' is True, so a missing value counts as empty.
-		If Not My.Computer.Registry.GetValue(REG_location.ToString(), "UserDefinedDefaultTaskInboxMap", Nothing) = "" Then
+		If Not My.Computer.Registry.GetValue(REG_location, "UserDefinedDefaultTaskInboxMap", Nothing) = "" Then
 			strMapPath = Registry.GetValue(REG_location, "UserDefinedDefaultTaskInboxMap", "")
-		ElseIf Not My.Computer.Registry.GetValue(REG_location.ToString(), "DefaultTaskInboxMap", Nothing) = "" Then
+		ElseIf Not My.Computer.Registry.GetValue(REG_location, "DefaultTaskInboxMap", Nothing) = "" Then
 			strMapPath = Registry.GetValue(REG_location, "DefaultTaskInboxMap", "")
 		Else
 			MsgBox("There is an issue locating the Default Task-Q Inbox Map. Task-Q may not have installed correctly. Please try again and contact support if the problem is not resolved")
@@ -160,7 +160,7 @@ Module M_Main
 		If File.Exists(strFileXmlTaskQueueList) Then
 			Try
 				xmlDoc = New XmlDocument()
-				xmlDoc.Load(CStr(strFileXmlTaskQueueList))
+				xmlDoc.Load(strFileXmlTaskQueueList)
 				tasksNode = xmlDoc.SelectSingleNode("MyTasks")
 
 				For Each node In tasksNode
