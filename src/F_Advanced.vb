@@ -9,7 +9,7 @@ Public Class F_Advanced
 
 
     Public Shared FormScreenPosition As Point
-    Public Shared PtrCaptureForm As IntPtr
+    Public Shared PtrAdvancedForm As IntPtr
     Public Shared _rect As RECT
     ''' <summary>
     ''' Fields must stay in the Win32 order Left, Top, Right, Bottom for GetWindowRect to fill them
@@ -574,8 +574,8 @@ Public Class F_Advanced
         Dim intTopDiff As Int32 = 25
         Dim intLeftDiff As Int32 = 25
 
-        PtrCaptureForm = Me.Handle
-        GetWindowRect(PtrCaptureForm, _rect)
+        PtrAdvancedForm = Me.Handle
+        GetWindowRect(PtrAdvancedForm, _rect)
 
         Dim formSettings As New F_Settings
 
